@@ -279,10 +279,10 @@ Public Class Form1
     End Sub
 
     Private Sub btnToggleView_Click(sender As Object, e As EventArgs)
-        ' Each flag is flipped on its own. The two are swapped only when they already differ, as
-        ' they do after a radio choice.
+        ' The faces are shown exactly when the vase is not, so each click draws the shape the
+        ' label names.
         showVase = Not showVase
-        showFaces = Not showFaces
+        showFaces = Not showVase
 
         ' Update the result label
         If showVase Then
