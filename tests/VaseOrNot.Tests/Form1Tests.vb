@@ -24,6 +24,15 @@ Public Class Form1Tests
         Assert.Equal(expected.ToArgb(), bmp.GetPixel(p.X, p.Y).ToArgb())
     End Sub
 
+    ' Asserts the result label and the fill at the vase point and at the face point.
+    Private Sub AssertView(form As Form, label As String, vase As Color, face As Color)
+        Assert.Equal(label, Result(form).Text)
+        Using bmp = Render(form)
+            AssertPixel(vase, bmp, vasePoint)
+            AssertPixel(face, bmp, facePoint)
+        End Using
+    End Sub
+
     ' The darkest pixel on the vertical through the top of the vase outline (200,50).
     Private Shared Function DarkestAtVaseTop(bmp As Bitmap) As Integer
         Return Enumerable.Range(40, 20).Min(Function(y) CInt(bmp.GetPixel(200, y).GetBrightness() * 255))
@@ -45,10 +54,8 @@ Public Class Form1Tests
             Assert.True(Find(Of CheckBox)(form, "Show Outline").Checked)
             Find(Of Button)(form, "Toggle View")
             Find(Of Button)(form, "Change Colors")
-            Assert.Equal("Currently seeing: Vase", Result(form).Text)
+            AssertView(form, "Currently seeing: Vase", Color.Silver, Color.DarkGray)
             Using bmp = Render(form)
-                AssertPixel(Color.Silver, bmp, vasePoint)
-                AssertPixel(Color.DarkGray, bmp, facePoint)
                 Assert.True(DarkestAtVaseTop(bmp) < 100)
             End Using
         End Using
@@ -60,20 +67,12 @@ Public Class Form1Tests
             Dim toggle = Find(Of Button)(form, "Toggle View")
 
             toggle.PerformClick()
-            Assert.Equal("Currently seeing: Faces", Result(form).Text)
             Assert.Equal(Color.DarkBlue, Result(form).ForeColor)
-            Using bmp = Render(form)
-                AssertPixel(Color.White, bmp, vasePoint)
-                AssertPixel(Color.DarkGray, bmp, facePoint)
-            End Using
+            AssertView(form, "Currently seeing: Faces", Color.White, Color.DarkGray)
 
             toggle.PerformClick()
-            Assert.Equal("Currently seeing: Vase", Result(form).Text)
             Assert.Equal(Color.DarkGreen, Result(form).ForeColor)
-            Using bmp = Render(form)
-                AssertPixel(Color.Silver, bmp, vasePoint)
-                AssertPixel(Color.White, bmp, facePoint)
-            End Using
+            AssertView(form, "Currently seeing: Vase", Color.Silver, Color.White)
         End Using
     End Sub
 
@@ -88,10 +87,7 @@ Public Class Form1Tests
                 {Color.Silver, Color.DarkGray}}
             For i = 0 To 3
                 change.PerformClick()
-                Using bmp = Render(form)
-                    AssertPixel(schemes(i, 0), bmp, vasePoint)
-                    AssertPixel(schemes(i, 1), bmp, facePoint)
-                End Using
+                AssertView(form, "Currently seeing: Vase", schemes(i, 0), schemes(i, 1))
             Next
         End Using
     End Sub
@@ -100,18 +96,10 @@ Public Class Form1Tests
     Public Sub Focus_DrawsOnlyTheChosenShape()
         Using form = Shown()
             Find(Of RadioButton)(form, "Focus on Faces").Checked = True
-            Assert.Equal("Focusing on: Faces", Result(form).Text)
-            Using bmp = Render(form)
-                AssertPixel(Color.White, bmp, vasePoint)
-                AssertPixel(Color.DarkGray, bmp, facePoint)
-            End Using
+            AssertView(form, "Focusing on: Faces", Color.White, Color.DarkGray)
 
             Find(Of RadioButton)(form, "Focus on Vase").Checked = True
-            Assert.Equal("Focusing on: Vase", Result(form).Text)
-            Using bmp = Render(form)
-                AssertPixel(Color.Silver, bmp, vasePoint)
-                AssertPixel(Color.White, bmp, facePoint)
-            End Using
+            AssertView(form, "Focusing on: Vase", Color.Silver, Color.White)
         End Using
     End Sub
 
