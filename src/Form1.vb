@@ -220,6 +220,7 @@ Public Class Form1
             If chkShowOutline.Checked Then
                 g.DrawPath(vasePen, vasePath)
             End If
+            vasePath.Dispose()
         End If
 
         ' Draw the faces (if showFaces is true)
@@ -247,6 +248,7 @@ Public Class Form1
             If chkShowOutline.Checked Then
                 g.DrawPath(facePen, leftFacePath)
             End If
+            leftFacePath.Dispose()
 
             ' Right face
             Dim rightFacePath As New GraphicsPath()
@@ -267,6 +269,7 @@ Public Class Form1
             If chkShowOutline.Checked Then
                 g.DrawPath(facePen, rightFacePath)
             End If
+            rightFacePath.Dispose()
         End If
 
         ' Add explanatory text at the bottom
@@ -276,6 +279,7 @@ Public Class Form1
         g.DrawString("Look at the center for vase" & Chr(13) & Chr(10) &
                     "Look at the sides for faces",
                     infoFont, infoBrush, New PointF(10, pnlDrawing.Height - 40))
+        infoFont.Dispose()
     End Sub
 
     Private Sub btnToggleView_Click(sender As Object, e As EventArgs)
