@@ -1,7 +1,7 @@
 Imports System.Drawing.Drawing2D
 
 ''' <summary>
-''' The constructor builds the form in code through InitializeComponent2 and CreateControls. The
+''' The constructor builds the form in code through InitializeForm and CreateControls. The
 ''' size and controls set there are what appear.
 ''' </summary>
 Public Class Form1
@@ -26,7 +26,7 @@ Public Class Form1
 
     Public Sub New()
         ' Set up form properties
-        InitializeComponent2()
+        InitializeForm()
 
         ' Setup controls
         CreateControls()
@@ -36,7 +36,7 @@ Public Class Form1
     End Sub
 
     ' Form properties initialization
-    Private Sub InitializeComponent2()
+    Private Sub InitializeForm()
         Me.Text = "Rubin's Vase Optical Illusion"
         Me.Size = New Size(800, 600)
         Me.StartPosition = FormStartPosition.CenterScreen
