@@ -182,12 +182,6 @@ Public Class Form1
 
         If showVase Then
             ' Draw the vase
-            Dim vaseRect As New Rectangle(
-                CInt(centerX - vaseWidth / 2),
-                CInt(centerY - vaseHeight / 2),
-                CInt(vaseWidth),
-                CInt(vaseHeight))
-
             ' Create vase path (top, middle, bottom)
             Dim vasePath As New GraphicsPath()
 
