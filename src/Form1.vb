@@ -58,14 +58,13 @@ Public Class Form1
 
         ' Create description label
         lblDescription = New Label()
-        ' Chr(13) & Chr(10) gives the Windows line break. With AutoSize off, the label stays
-        ' 300x150 however long the text is.
-        lblDescription.Text = "A vase or not? What do you see? " & Chr(13) & Chr(10) &
-                             "Perhaps you didn't see any faces, but a vase? " & Chr(13) & Chr(10) &
-                             "That's possible too! This illusion is called 'Rubin's Vase' " & Chr(13) & Chr(10) &
-                             "and was named after the scientist who first discovered it. " & Chr(13) & Chr(10) &
-                             "It depends on which lines you focus on. " & Chr(13) & Chr(10) &
-                             "If you look at the center, you see a vase. " & Chr(13) & Chr(10) &
+        ' With AutoSize off, the label stays 300x150 however long the text is.
+        lblDescription.Text = "A vase or not? What do you see? " & vbCrLf &
+                             "Perhaps you didn't see any faces, but a vase? " & vbCrLf &
+                             "That's possible too! This illusion is called 'Rubin's Vase' " & vbCrLf &
+                             "and was named after the scientist who first discovered it. " & vbCrLf &
+                             "It depends on which lines you focus on. " & vbCrLf &
+                             "If you look at the center, you see a vase. " & vbCrLf &
                              "If you look at the sides of the drawing, you see the faces."
         lblDescription.Font = New Font("Arial", 10)
         lblDescription.ForeColor = Color.DarkSlateGray
@@ -270,7 +269,7 @@ Public Class Form1
         Dim infoFont As New Font("Arial", 8, FontStyle.Italic)
         Dim infoBrush As Brush = Brushes.DarkGray
         ' 40 pixels from the bottom leaves room for two lines of 8-point text.
-        g.DrawString("Look at the center for vase" & Chr(13) & Chr(10) &
+        g.DrawString("Look at the center for vase" & vbCrLf &
                     "Look at the sides for faces",
                     infoFont, infoBrush, New PointF(10, pnlDrawing.Height - 40))
         infoFont.Dispose()
