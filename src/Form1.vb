@@ -267,11 +267,10 @@ Public Class Form1
 
         ' Add explanatory text at the bottom
         Dim infoFont As New Font("Arial", 8, FontStyle.Italic)
-        Dim infoBrush As Brush = Brushes.DarkGray
         ' 40 pixels from the bottom leaves room for two lines of 8-point text.
         g.DrawString("Look at the center for vase" & vbCrLf &
                     "Look at the sides for faces",
-                    infoFont, infoBrush, New PointF(10, pnlDrawing.Height - 40))
+                    infoFont, Brushes.DarkGray, New PointF(10, pnlDrawing.Height - 40))
         infoFont.Dispose()
     End Sub
 
